@@ -484,9 +484,9 @@ Partial Class Reports_GreyHound_SaleByProductForMarketingReport
     Protected Sub cmdExportData_Click(ByVal sender As Object, ByVal e As EventArgs) Handles cmdExportData.Click
         'เพิ่ม style sheet เพื่อคุม  เรืื่อง backgroup color  
         Dim strExportFile As String = "SaleByProductReport" & Date.Now.ToString("yyyyMMdd_HHmmss", invc) & ".xls"
-        ' Every "REPORTS" in the page's folder path, in upper case, is removed, then the CSS path
-        ' is added. For example, C:\SITE\REPORTS becomes C:\SITE\StyleSheet\admin.css.
-        Dim strStyleSheet As String = Replace(UCase(System.IO.Path.GetDirectoryName(Request.ServerVariables("PATH_TRANSLATED"))), UCase("Reports"), "") & "StyleSheet\admin.css"
+        ' Every "Reports" in the page's folder path, in any case, is removed, then the CSS path
+        ' is added. For example, C:\Site\Reports becomes C:\Site\StyleSheet\admin.css.
+        Dim strStyleSheet As String = Replace(System.IO.Path.GetDirectoryName(Request.ServerVariables("PATH_TRANSLATED")), "Reports", "", Compare:=CompareMethod.Text) & "StyleSheet\admin.css"
         Dim strExportCharSet As String = BackOfficeSettingSQL.BackOfficeSettingWebUtil.GetExportCharSetWhenExportToExcel
         ' This exports whatever the last Generate Report run stored. It is empty if none ran in
         ' this session or the last run stopped on a bad date.
