@@ -51,7 +51,7 @@ Namespace ReportModule
             For intRow = 0 To dtSale.Rows.Count - 1
                 drSale = dtSale.Rows(intRow)
                 If isGroupBySaleMode AndAlso (intRow = 0 OrElse drSale("LineSaleModeID") <> dtSale.Rows(intRow - 1)("LineSaleModeID")) Then
-                    sbReport.Append("<tr bgcolor=""" & strHeadingBGColor & """><td class=""smallTdHeader"" colspan=""" & If(isDisplayVatDetail, 17, 15) & """>" & drSale("SaleModeName") & "</td></tr>")
+                    sbReport.Append("<tr bgcolor=""" & strHeadingBGColor & """><td class=""smallTdHeader"" colspan=""" & If(isDisplayVatDetail, 16, 14) & """>" & drSale("SaleModeName") & "</td></tr>")
                 End If
                 Dim decSum(3) As Decimal
                 AddSums(decSum, drSale)

@@ -95,7 +95,8 @@ Partial Class Reports_GreyHound_SaleByProductForMarketingReport
 
                 End If
             Catch ex As Exception
-                errorMsg.InnerHtml = ex.ToString
+                showPage.Visible = False
+                errorMsg.InnerHtml = ex.Message
             End Try
         Else
             showPage.Visible = False
@@ -244,10 +245,13 @@ Partial Class Reports_GreyHound_SaleByProductForMarketingReport
     ''' This rebuilds the shop list from the current master shop ticks.
     ''' </summary>
     Protected Sub chklMasterShop_SelectedIndexChanged(ByVal sender As Object, ByVal e As EventArgs) Handles chklMasterShop.SelectedIndexChanged
+        If showPage.Visible = False Then Return
         LoadShopIntoCheckBoxList()
     End Sub
 
     Protected Sub cmdDisplayReport_Click(ByVal sender As Object, ByVal e As EventArgs) Handles cmdDisplayReport.Click
+        ' Nothing is built when Page_Load hid the page: access was denied or its data failed to load.
+        If showPage.Visible = False Then Return
         ' This is cleared first, so an early return on a bad date leaves nothing to export instead
         ' of the previous report.
         Session("ReportResult") = ""
@@ -447,7 +451,7 @@ Partial Class Reports_GreyHound_SaleByProductForMarketingReport
         Dim sbTableHeader As StringBuilder = New StringBuilder
         sbTableHeader.Append("<table border=""1"" cellpadding=""4"" cellspacing=""0"" style=""border-collapse:collapse;"" width=""100%"">")
         sbTableHeader.Append("<tr>")
-        sbTableHeader.Append("<th align=""center"" class=""smallTdHeader"" bgcolor=""" & strbgColor & """></td>")
+        sbTableHeader.Append("<th align=""center"" class=""smallTdHeader"" bgcolor=""" & strbgColor & """></th>")
 
         Dim strGroupLabel As String = BackOfficeReport.GetLanguageText(dtSaleReportLangData, 150, strLangColumnName, "Group")
         sbTableHeader.Append("<th align=""center"" class=""smallTdHeader"" bgcolor=""" & strbgColor & """>" & strGroupLabel & "</th>")
@@ -474,7 +478,7 @@ Partial Class Reports_GreyHound_SaleByProductForMarketingReport
         sbTableHeader.Append("<th align=""center"" class=""smallTdHeader"" bgcolor=""" & strbgColor & """>" & dtSaleReportLangData.Rows(40).Item(strLangColumnName) & "</th>")
         sbTableHeader.Append("<th align=""center"" class=""smallTdHeader"" bgcolor=""" & strbgColor & """>" & dtSaleReportLangData.Rows(35).Item(strLangColumnName) & "</th>")
 
-        sbTableHeader.Append("<th align=""center"" class=""smallTdHeader"" bgcolor=""" & strbgColor & """></td>")
+        sbTableHeader.Append("<th align=""center"" class=""smallTdHeader"" bgcolor=""" & strbgColor & """></th>")
 
         sbTableHeader.Append("</tr>")
 
