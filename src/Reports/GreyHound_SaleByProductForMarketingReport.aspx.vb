@@ -61,7 +61,7 @@ Partial Class Reports_GreyHound_SaleByProductForMarketingReport
 
                 dtLangDefault = getProp.GetLangData(999, 2, -1, Request)
 
-                SetLangaugeDataTable()
+                SetLanguageDataTable()
 
                 ' Item texts are reloaded on every request from language rows 2 and 3. The Values
                 ' are what the report receives, and the list must hold at least two items.
@@ -127,7 +127,7 @@ Partial Class Reports_GreyHound_SaleByProductForMarketingReport
         BackOfficeSettingSQL.BackOfficeSettingWebUtil.SetDisplayYearCombo(cboRangeEndYear, dtLangDefault, langID, strCultureString)
     End Sub
 
-    Private Sub SetLangaugeDataTable()
+    Private Sub SetLanguageDataTable()
         Dim appPath As String
         Dim strLanguageData As String
         Dim intLength As Integer
@@ -395,8 +395,8 @@ Partial Class Reports_GreyHound_SaleByProductForMarketingReport
         QtyData = New DataSet
         dt = New DataTable
 
-        Dim strCateaoryList() As String
-        strCateaoryList = New String(-1) {}
+        Dim strCategoryList() As String
+        strCategoryList = New String(-1) {}
         Dim strShopClause As String
         strShopClause = ""
         Dim intTypeBox As Integer
@@ -421,7 +421,7 @@ Partial Class Reports_GreyHound_SaleByProductForMarketingReport
         ' Page_Load always selects one item, so SelectedIndex is never -1 here.
         strProductOrdering = ReportProductOrdering.Items(ReportProductOrdering.SelectedIndex).Value
 
-        ResultData.InnerHtml = rpt.GH_SaleReportByProduct(dt, AmountData, QtyData, strCateaoryList, strProductOrdering, isSelectedAllSaleMode, BackOfficeSettingSQL.BackOfficeSettingWebUtil.GrayBGColor, _
+        ResultData.InnerHtml = rpt.GH_SaleReportByProduct(dt, AmountData, QtyData, strCategoryList, strProductOrdering, isSelectedAllSaleMode, BackOfficeSettingSQL.BackOfficeSettingWebUtil.GrayBGColor, _
               BackOfficeSettingSQL.BackOfficeSettingWebUtil.AdminBGColor, _
               CInt(Session("LangID")), intTypeID, intTypeBox, strSaleModeSelected, strStartDate, strEndDate, _
               strShopInfoClause, False, False, strPath, chkGroupBySaleMode.Checked, CInt(Session("StaffRole")), objCnn)
