@@ -256,7 +256,7 @@ Partial Class Reports_GreyHound_SaleByProductForMarketingReport
         ' of the previous report.
         Session("ReportResult") = ""
 
-        Dim strGroupIDClause As String = ""
+        Dim strShopNameList As String = ""
         Dim strShopInfoClause As String = ""
         Dim intCountSelected_chklShopInfo As Integer = 0
 
@@ -264,8 +264,8 @@ Partial Class Reports_GreyHound_SaleByProductForMarketingReport
         For i = 0 To chklShopInfo.Items.Count - 1
             If chklShopInfo.Items(i).Selected = True Then
                 strShopInfoClause &= chklShopInfo.Items(i).Value & ", "
-                ' Shop names, not IDs, are collected here for the heading text.
-                strGroupIDClause &= chklShopInfo.Items(i).Text & ", "
+                ' Shop names are collected here for the heading text.
+                strShopNameList &= chklShopInfo.Items(i).Text & ", "
                 intCountSelected_chklShopInfo = intCountSelected_chklShopInfo + 1
             End If
         Next
@@ -302,8 +302,8 @@ Partial Class Reports_GreyHound_SaleByProductForMarketingReport
         ' an empty shop list. With some shops ticked, it shows their names instead.
         If intCountSelected_chklShopInfo = chklShopInfo.Items.Count Then
             strCondition = strCondition & BackOfficeReport.GetLanguageText(dtSaleReportLangData, 70, strLangColumnName, "All Shop")
-        ElseIf (strGroupIDClause <> "") Then
-            strCondition = strCondition & Mid(strGroupIDClause, 1, Len(strGroupIDClause) - 2)
+        ElseIf (strShopNameList <> "") Then
+            strCondition = strCondition & Mid(strShopNameList, 1, Len(strShopNameList) - 2)
         End If
 
         '---------------------------------------- Header -----------------------------------------------
