@@ -131,7 +131,6 @@ Partial Class Reports_GreyHound_SaleByProductForMarketingReport
         Dim appPath As String
         Dim strLanguageData As String
         Dim intLength As Integer
-        Dim strLangColumn As String
         appPath = Request.PhysicalApplicationPath 'path of this web
 
         strLanguageData = "Language01.xml" 'Language File
@@ -139,7 +138,6 @@ Partial Class Reports_GreyHound_SaleByProductForMarketingReport
         If (Session("LangID") Is Nothing) Then
             Session("LangID") = 1
         End If
-        strLangColumn = "lang" & Session("LangID").ToString
 
         ' dtLangData feeds SetTextInLabel. dtSaleReportLangData below is read by row index
         ' elsewhere in this page.
@@ -175,7 +173,7 @@ Partial Class Reports_GreyHound_SaleByProductForMarketingReport
         NewItem.Text = "Free"
         ' "Free" is always appended after the database modes, with value -99. It is ticked by
         ' default and travels in the same ID list as real modes.
-        NewItem.Value = 99 * -1
+        NewItem.Value = -99
         NewItem.Selected = True
         chklSaleMode.Items.Add(NewItem)
         chkSelectAllSaleMode.Checked = True
@@ -384,7 +382,6 @@ Partial Class Reports_GreyHound_SaleByProductForMarketingReport
         Dim strStartDate As String
         Dim strEndDate As String
         Dim strPath As String
-        Dim objBackOfficeReport As New BackOfficeReport
         strPath = Util.GetLangPath(Request.PhysicalApplicationPath)
 
         Dim rpt As New ReportV6
@@ -397,8 +394,6 @@ Partial Class Reports_GreyHound_SaleByProductForMarketingReport
 
         Dim strCategoryList() As String
         strCategoryList = New String(-1) {}
-        Dim strShopClause As String
-        strShopClause = ""
         Dim intTypeBox As Integer
         intTypeBox = 1
         Dim intTypeID As Integer
